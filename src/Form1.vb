@@ -72,7 +72,7 @@ Public Class Form1
                 Dim args() As Object = New Object() {Me.txtOutPut}
                 ' An exception thrown by the snippet arrives wrapped in a
                 ' TargetInvocationException, and that wrapper's message is what the Catch shows.
-                Dim t As Type = lNovaClasseTexto.GetType().InvokeMember("ResultadoTexto", _
+                lNovaClasseTexto.GetType().InvokeMember("ResultadoTexto", _
                                                                         BindingFlags.InvokeMethod, Nothing, _
                                                                                            lNovaClasseTexto, args)
             End If
