@@ -61,7 +61,7 @@ Public Class Form1
             If lCompiladorResultados.Errors.Count > 0 Then
 
                 For Each o In lCompiladorResultados.Errors
-                    MessageBox.Show((o).ToString())
+                    MessageBox.Show(o.ToString())
                 Next
             Else
                 ' The wrapper declares no namespace, so the type is found as TempClass. If that
